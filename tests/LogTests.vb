@@ -27,8 +27,9 @@ Public Class LogTests
         File.WriteAllText(strFile, strOld)
         WriteErrorLog("new")
         Assert.Equal(strOld, File.ReadAllText(Path.Combine(strFolder, Format(Now, "yyyy-MM-dd") + "_ZugFerdError.txt")))
-        Assert.Contains(" new" + vbCrLf, File.ReadAllText(strFile))
-        Assert.DoesNotContain("x", File.ReadAllText(strFile))
+        Dim strNew As String = File.ReadAllText(strFile)
+        Assert.Contains(" new" + vbCrLf, strNew)
+        Assert.DoesNotContain("x", strNew)
     End Sub
 
     <Fact>
