@@ -14,6 +14,11 @@ Module Log
                     ' with a day prefix and a new file is started.
                     If fiFileInfo.Length > 2097152 Then
                         Dim strBackupFile As String = fiFileInfo.DirectoryName + "\" + Format(Now, "yyyy-MM-dd") + "_" + fiFileInfo.Name
+                        Dim iBackup As Integer = 1
+                        Do While File.Exists(strBackupFile)
+                            iBackup += 1
+                            strBackupFile = fiFileInfo.DirectoryName + "\" + Format(Now, "yyyy-MM-dd") + "_" + CStr(iBackup) + "_" + fiFileInfo.Name
+                        Loop
                         fiFileInfo.MoveTo(strBackupFile)
                     End If
                 End If

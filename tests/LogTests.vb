@@ -30,6 +30,13 @@ Public Class LogTests
         Dim strNew As String = File.ReadAllText(strFile)
         Assert.Contains(" new" + vbCrLf, strNew)
         Assert.DoesNotContain("x", strNew)
+        ' A second roll-over on the same day keeps the first backup and still writes the entry.
+        Dim strAgain As New String("y"c, 2097153)
+        File.WriteAllText(strFile, strAgain)
+        WriteErrorLog("again")
+        Assert.Equal(strOld, File.ReadAllText(Path.Combine(strFolder, Format(Now, "yyyy-MM-dd") + "_ZugFerdError.txt")))
+        Assert.Equal(strAgain, File.ReadAllText(Path.Combine(strFolder, Format(Now, "yyyy-MM-dd") + "_2_ZugFerdError.txt")))
+        Assert.Contains(" again" + vbCrLf, File.ReadAllText(strFile))
     End Sub
 
     <Fact>
